@@ -7,6 +7,8 @@ Public Class SettingsPageTests
     Private ReadOnly client As New HttpClient
     Private Shared ReadOnly siteRoot As String = Environment.GetEnvironmentVariable("SITE_ROOT")
     Private Shared ReadOnly siteUrl As String = Environment.GetEnvironmentVariable("SITE_URL")
+    Private Shared ReadOnly connectionString As String =
+        XDocument.Load(IO.Path.Combine(siteRoot, "web.config"))...<add>.First(Function(a) a.@name = "POS").@connectionString
 
     <Fact>
     Public Sub OpeningThePageShowsTheStoredSettings()
@@ -78,8 +80,7 @@ Public Class SettingsPageTests
     End Function
 
     Private Shared Function Db(sql As String) As DataTable
-        Dim config = XDocument.Load(IO.Path.Combine(siteRoot, "web.config"))
-        Using cnn As New MySqlConnection(config...<add>.First(Function(a) a.@name = "POS").@connectionString)
+        Using cnn As New MySqlConnection(connectionString)
             cnn.Open()
             Dim dt As New DataTable
             dt.Load(New MySqlCommand(sql, cnn).ExecuteReader())
