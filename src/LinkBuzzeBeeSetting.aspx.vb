@@ -13,7 +13,7 @@ Partial Public Class LinkOtherSystem_LinkBuzzeBeeSetting
     Dim FormatObject As New FormatClass
 
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
-        If (User.Identity.IsAuthenticated <= False And Session("LinkToBuzzeBeeSetting")) Or System.Configuration.ConfigurationManager.AppSettings("ForTestData") = "1" Then
+        If (User.Identity.IsAuthenticated = True And Session("LinkToBuzzeBeeSetting")) Or System.Configuration.ConfigurationManager.AppSettings("ForTestData") = "1" Then
             Try
 
                 objCnn = dbUtil.EstablishConnection()
@@ -52,7 +52,7 @@ Partial Public Class LinkOtherSystem_LinkBuzzeBeeSetting
                     End If
                 End If
             Catch ex As Exception
-
+                Me.dvErrorMsg.InnerHtml = ex.ToString()
             End Try
         End If
     End Sub
