@@ -17,7 +17,7 @@ Partial Public Class LinkOtherSystem_LinkBuzzeBeeSetting
             Try
 
                 objCnn = dbUtil.EstablishConnection()
-                SetLangaugeDataTable()
+                SetLanguageDataTable()
 
 
                 If Not Page.IsPostBack Then
@@ -61,11 +61,11 @@ Partial Public Class LinkOtherSystem_LinkBuzzeBeeSetting
         objCnn.Close()
     End Sub
 
-    Private Sub SetLangaugeDataTable()
+    Private Sub SetLanguageDataTable()
         Dim appPath As String = Request.PhysicalApplicationPath
         Dim fileName = "Language09.xml"
         Dim localID As String
-        Dim nodeIDForTopOfMenu As Integer = 9005 ' Setting is under Back Office Langauge
+        Dim nodeIDForTopOfMenu As Integer = 9005 ' Setting is under Back Office Language
         If Session("LangID") Is Nothing Then
             Session("LangID") = 1
         End If
