@@ -64,13 +64,11 @@ Partial Public Class LinkOtherSystem_LinkBuzzeBeeSetting
     Private Sub SetLanguageDataTable()
         Dim appPath As String = Request.PhysicalApplicationPath
         Dim fileName = "Language09.xml"
-        Dim localID As String
         Dim nodeIDForTopOfMenu As Integer = 9005 ' Setting is under Back Office Language
         If Session("LangID") Is Nothing Then
             Session("LangID") = 1
         End If
 
-        localID = "lang" & Session("LangID").ToString()
             dtLangData = POSBackOfficeReport.BackOfficeReport.GetLanguageDataTable(appPath, fileName, nodeIDForTopOfMenu, 1)
 
     End Sub
